@@ -97,6 +97,7 @@ Public Class Form1
             oda.SelectCommand = oledbCommand
             ' Fill uses the open connection as it is.
             oda.Fill(dt)
+            DataGrid1.DataSource = dt
 
             ' (3.5) Build a string for each row in the datatable and append it to the TextBox
             With dt
