@@ -72,49 +72,52 @@ Public Class Form1
             ' (2.2) Open an OleDbConnection and read all the work sheet names in the file
             '       Open the connection
             Dim excelConnection As New OleDbConnection(excelConnectionString)
-            excelConnection.Open()
+            Try
+                excelConnection.Open()
 
-            '===========================================================================
-            ' (3) READ EACH WORKSHEET IN THE FILE
-            '===========================================================================
-            ' (3.1) Retrieve a DataTable of all the worksheet names within Excel spreadsheet
-            dtSheet = excelConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+                '===========================================================================
+                ' (3) READ EACH WORKSHEET IN THE FILE
+                '===========================================================================
+                ' (3.1) Retrieve a DataTable of all the worksheet names within Excel spreadsheet
+                dtSheet = excelConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
 
-            ' (3.2) Read the name of the first sheet from the datatable that contains all sheets
-            drSheet = dtSheet.Rows(0)
-            ' Rows(0) is the first table the schema lists, and it throws when the file has no
-            ' tables.
-            sheet = CStr(drSheet("TABLE_NAME"))
+                ' (3.2) Read the name of the first sheet from the datatable that contains all sheets
+                drSheet = dtSheet.Rows(0)
+                ' Rows(0) is the first table the schema lists, and it throws when the file has no
+                ' tables.
+                sheet = CStr(drSheet("TABLE_NAME"))
 
-            ' (3.3) Initialize the OlDbCommand object and pass the query in parameter 
-            '       Add the connection to the command
-            Dim oledbCommand As OleDbCommand = New OleDbCommand(String.Format(strSQL, sheet))
-            ' The command was built without a connection, so one must be set before Fill runs.
-            oledbCommand.Connection = excelConnection
+                ' (3.3) Initialize the OlDbCommand object and pass the query in parameter 
+                '       Add the connection to the command
+                Dim oledbCommand As OleDbCommand = New OleDbCommand(String.Format(strSQL, sheet))
+                ' The command was built without a connection, so one must be set before Fill runs.
+                oledbCommand.Connection = excelConnection
 
-            ' (3.4) Using the adapter execute the command and load the worksheet data 
-            '       and fill the datatable
-            oda.SelectCommand = oledbCommand
-            ' Fill uses the open connection as it is.
-            oda.Fill(dt)
-            DataGrid1.DataSource = dt
+                ' (3.4) Using the adapter execute the command and load the worksheet data 
+                '       and fill the datatable
+                oda.SelectCommand = oledbCommand
+                ' Fill uses the open connection as it is.
+                oda.Fill(dt)
+                DataGrid1.DataSource = dt
 
-            ' (3.5) Build a string for each row in the datatable and append it to the TextBox
-            With dt
-                ' Columns are read by position, so the sheet needs at least three columns. An
-                ' empty sheet skips the loop. Empty cells come back as DBNull, which the &
-                ' operator turns into empty text. TextBox1 is not cleared, so each load appends
-                ' after the earlier output.
-                For i = 0 To .Rows.Count - 1
-                    ' Append the data from each row in a loop
-                    TextBox1.Text += "User " & .Rows(i)(0) & " answered question one with " & .Rows(i)(1) & ", and question two with " & .Rows(i)(2) & vbCrLf
+                ' (3.5) Build a string for each row in the datatable and append it to the TextBox
+                With dt
+                    ' Columns are read by position, so the sheet needs at least three columns. An
+                    ' empty sheet skips the loop. Empty cells come back as DBNull, which the &
+                    ' operator turns into empty text. TextBox1 is not cleared, so each load appends
+                    ' after the earlier output.
+                    For i = 0 To .Rows.Count - 1
+                        ' Append the data from each row in a loop
+                        TextBox1.Text += "User " & .Rows(i)(0) & " answered question one with " & .Rows(i)(1) & ", and question two with " & .Rows(i)(2) & vbCrLf
 
-                Next
-            End With
+                    Next
+                End With
 
-            ' (3.6) close the excel connection
-            excelConnection.Close()
-            excelConnection.Dispose()
+            Finally
+                ' (3.6) close the excel connection
+                excelConnection.Close()
+                excelConnection.Dispose()
+            End Try
 
         End If ' (1.4) end look for filename and only execute when path is found
 
