@@ -46,7 +46,7 @@ Public Class Form1
         Dim sheet As String
         ' The brackets let a sheet name that holds spaces or a "$" be used as a table name.
         Dim strSQL As String = "SELECT * FROM [{0}]"
-        Dim strExcelFilePath As OpenFileDialog = New OpenFileDialog()
+        Dim excelFileDialog As OpenFileDialog = New OpenFileDialog()
         Dim sbData As New StringBuilder()
 
 
@@ -55,19 +55,19 @@ Public Class Form1
         DataGrid1.DataSource = Nothing
 
         ' (1.3) Get the path to Excel file from which the data will be read
-        strExcelFilePath.Filter = "Excel Spreadsheets (*.xls)|*.xls"
+        excelFileDialog.Filter = "Excel Spreadsheets (*.xls)|*.xls"
         ' The dialog result is not checked. A cancelled dialog leaves FileName empty, which the
         ' length test below catches.
-        strExcelFilePath.ShowDialog()
+        excelFileDialog.ShowDialog()
 
         ' (1.4) Look for filename and only execute when path is found
-        If (strExcelFilePath.FileName.Length > 0) Then
+        If (excelFileDialog.FileName.Length > 0) Then
 
             '===========================================================================
             ' (2) CREATE THE OLEDB CONNECTION STRING USING THE SELECTED FILEPATH
             '===========================================================================
             ' (2.1) Create OLEDB connection string
-            Dim excelConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strExcelFilePath.FileName & ";Extended Properties=Excel 8.0;"
+            Dim excelConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & excelFileDialog.FileName & ";Extended Properties=Excel 8.0;"
 
             ' (2.2) Open an OleDbConnection and read all the work sheet names in the file
             '       Open the connection
