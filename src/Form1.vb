@@ -1,5 +1,4 @@
 Imports System.Data.OleDb
-Imports System.Text
 
 Public Class Form1
 
@@ -47,7 +46,6 @@ Public Class Form1
         ' The brackets let a sheet name that holds spaces or a "$" be used as a table name.
         Dim strSQL As String = "SELECT * FROM [{0}]"
         Dim excelFileDialog As OpenFileDialog = New OpenFileDialog()
-        Dim sbData As New StringBuilder()
 
 
         ' (1.2) Clear the data before a new load so that data does not get appended
