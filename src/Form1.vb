@@ -85,7 +85,7 @@ Public Class Form1
                 ' tables.
                 sheet = CStr(drSheet("TABLE_NAME"))
 
-                ' (3.3) Initialize the OlDbCommand object and pass the query in parameter 
+                ' (3.3) Initialize the OleDbCommand object and pass the query in parameter 
                 '       Add the connection to the command
                 Dim oledbCommand As OleDbCommand = New OleDbCommand(String.Format(strSQL, sheet))
                 ' The command was built without a connection, so one must be set before Fill runs.
